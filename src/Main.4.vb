@@ -98,37 +98,35 @@ Partial Public Class Main
         IP_UDP(1) = ""
         lbARVIGO.Items.Clear()
         NumberOfPackets = Client.Available
-        ' Estimates the reply count from the bytes already queued. For example, 64 queued bytes
-        ' give Round((64 - 4) / 30) = 2, so indexes 0 to 2 are read.
-        Dim TotalPackets As Integer = Math.Round((NumberOfPackets - 4) / 30)
+        ' Counts the replies read; the device list runs over indexes 1 to TotalPackets.
+        Dim TotalPackets As Integer = 0
 
         Dim abc As Integer
         Dim DeviceList As String
         Dim Length As Integer
+        ' Reads until nothing is queued. The query's own 4-byte echo is passed over wherever it
+        ' comes, and each 30-byte reply is stored at the next index, so the list starts at 1.
         While NumberOfPackets > 0
-            For x As Integer = 0 To TotalPackets
-                receivedData = Client.Receive(receivePoint)
-                ' The first datagram read is never parsed for a MAC, so only its IP is stored, at
-                ' index 0. The device list starts at index 1.
-                If FirstPacket Then
-                    ' The MAC is taken from bytes 24 to 29 of the reply. Hex gives upper-case
-                    ' digits with no leading zero, so bytes 1 to 5 are padded to two digits below.
-                    DataBlock(0) = Hex(receivedData(24))
-                    DataBlock(1) = Hex(receivedData(25))
-                    DataBlock(2) = Hex(receivedData(26))
-                    DataBlock(3) = Hex(receivedData(27))
-                    DataBlock(4) = Hex(receivedData(28))
-                    DataBlock(5) = Hex(receivedData(29))
-                    If DataBlock(1).Length < 2 Then DataBlock(1) = "0" & DataBlock(1)
-                    If DataBlock(2).Length < 2 Then DataBlock(2) = "0" & DataBlock(2)
-                    If DataBlock(3).Length < 2 Then DataBlock(3) = "0" & DataBlock(3)
-                    If DataBlock(4).Length < 2 Then DataBlock(4) = "0" & DataBlock(4)
-                    If DataBlock(5).Length < 2 Then DataBlock(5) = "0" & DataBlock(5)
-                    ' The first MAC byte is not padded here; the list line adds a leading "0" in
-                    ' front of it instead.
-                    MAC_UDP(x) = DataBlock(0) & ":" & DataBlock(1) & ":" & DataBlock(2) & ":" & DataBlock(3) & ":" & DataBlock(4) & ":" & DataBlock(5)
-
-                End If
+            receivedData = Client.Receive(receivePoint)
+            If receivedData.Length = 30 Then
+                TotalPackets = TotalPackets + 1
+                Dim x As Integer = TotalPackets
+                ' The MAC is taken from bytes 24 to 29 of the reply. Hex gives upper-case
+                ' digits with no leading zero, so bytes 1 to 5 are padded to two digits below.
+                DataBlock(0) = Hex(receivedData(24))
+                DataBlock(1) = Hex(receivedData(25))
+                DataBlock(2) = Hex(receivedData(26))
+                DataBlock(3) = Hex(receivedData(27))
+                DataBlock(4) = Hex(receivedData(28))
+                DataBlock(5) = Hex(receivedData(29))
+                If DataBlock(1).Length < 2 Then DataBlock(1) = "0" & DataBlock(1)
+                If DataBlock(2).Length < 2 Then DataBlock(2) = "0" & DataBlock(2)
+                If DataBlock(3).Length < 2 Then DataBlock(3) = "0" & DataBlock(3)
+                If DataBlock(4).Length < 2 Then DataBlock(4) = "0" & DataBlock(4)
+                If DataBlock(5).Length < 2 Then DataBlock(5) = "0" & DataBlock(5)
+                ' The first MAC byte is not padded here; the list line adds a leading "0" in
+                ' front of it instead.
+                MAC_UDP(x) = DataBlock(0) & ":" & DataBlock(1) & ":" & DataBlock(2) & ":" & DataBlock(3) & ":" & DataBlock(4) & ":" & DataBlock(5)
 
                 IP_UDP(x) = receivePoint.ToString
                 ' The endpoint string has the form "ip:port", so the part before the first colon
@@ -143,14 +141,13 @@ Partial Public Class Main
                     IP_UDP(x) = IP_UDP(x) & " "
                     Length = IP_UDP(x).Length
                 End While
-                NumberOfPackets = Client.Available
-                FirstPacket = True
-            Next
+            End If
+            NumberOfPackets = Client.Available
         End While
         For abc = 1 To TotalPackets
             DeviceList = DeviceList & IP_UDP(abc) & "MAC: 0" & MAC_UDP(abc) & vbCr
         Next
-        ' A device counts as found only when a second datagram filled index 1.
+        ' A device counts as found only when a reply filled index 1.
         If IP_UDP(1) = Nothing Then
             ArvigoFound = False
             NoArvigo()
@@ -191,6 +188,18 @@ Partial Public Class Main
             btnGetDSPIP.Enabled = False
         End If
         btnSearchArvigo.Enabled = True
+    End Sub
+
+    ' Without a device the two Set buttons of the Network setup page have nothing to act on.
+    Sub NoArvigo()
+        AppendButtons(btnSetxPicoIP, False)
+        AppendButtons(btnSetIPDSPnew, False)
+    End Sub
+
+    ' With a device found, each Set button comes back when its address mask is complete.
+    Sub ArvigoAvailable()
+        If mtbIPxPicoNew.MaskCompleted Then AppendButtons(btnSetxPicoIP, True)
+        If mtbIPDSPNew.MaskCompleted Then AppendButtons(btnSetIPDSPnew, True)
     End Sub
 
     'Set IP of xPico
@@ -262,12 +271,42 @@ Partial Public Class Main
         MSARVIGOSetup.Enabled = True
     End Sub
 
+    ' Set is enabled only when the new address is complete and a device has been found.
+    Private Sub mtbIPxPicoNew_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs) Handles mtbIPxPicoNew.KeyUp
+        btnSetxPicoIP.Enabled = mtbIPxPicoNew.MaskCompleted And ArvigoFound
+    End Sub
+
+    Private Sub mtbIPArvigoNew_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs) Handles mtbIPArvigoNew.KeyUp
+        btnSetIPArvigo.Enabled = mtbIPArvigoNew.MaskCompleted And ArvigoFound
+    End Sub
+
+    Private Sub btnSetIPArvigo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetIPArvigo.Click
+        mtbIPxPicoNew.Text = mtbIPArvigoNew.Text
+        btnSetxPicoIP_Click(sender, e)
+    End Sub
+
     'Open Menus
     Private Sub MSARVIGOSetup_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MSARVIGOSetup.MouseEnter
         MSARVIGOSetup.ForeColor = System.Drawing.Color.White
     End Sub
     Private Sub MSARVIGOSetup_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles MSARVIGOSetup.MouseLeave
         MSARVIGOSetup.ForeColor = System.Drawing.Color.Gainsboro
+    End Sub
+
+    Private Sub MSARVIGOSetup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MSARVIGOSetup.Click
+        gbARVIGOSetup.Visible = True
+        gbNetworkSetup.Visible = False
+        gbNetworkAdapter.Visible = False
+        ' Main_Load hides these when there are several adapters.
+        btnConnect.Visible = True
+        btnDisconnect.Visible = True
+        btnIdentify.Visible = True
+    End Sub
+
+    Private Sub MSNetworkSetup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MSNetworkSetup.Click
+        gbNetworkSetup.Visible = True
+        If Multinetwork Then gbNetworkAdapter.Visible = True
+        gbARVIGOSetup.Visible = False
     End Sub
 
     Private Sub MSNetworkSetup_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MSNetworkSetup.MouseEnter
@@ -559,6 +598,38 @@ Partial Public Class Main
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Opens the TCP session to the device's setup port in tnSocket. Every read passes
+    ''' tnSocket.ReceiveBufferSize as its count into inStream, so the receive buffer is kept within
+    ''' inStream's 10001 bytes (Linux may report twice the size that is set).
+    ''' </summary>
+    Sub Connect(ByVal IP As String, ByVal Port As String)
+        remoteIPAddress = IPAddress.Parse(IP)
+        ep = New IPEndPoint(remoteIPAddress, Convert.ToInt32(Port))
+        tnSocket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
+        tnSocket.ReceiveBufferSize = 4096
+        tnSocket.Connect(ep)
+    End Sub
+
+    ' Sends a CR on the setup session and reads the answer into returndata.
+    Sub SendCr9999()
+        Command = vbCr
+        SendBytes = System.Text.Encoding.ASCII.GetBytes(CType(Command, String))
+
+        tnSocket.Send(SendBytes, SendBytes.Length, 0)
+        Thread.Sleep(200)
+        returndata = ""
+        While tnSocket.Available > 0
+            tnSocket.Receive(inStream, tnSocket.ReceiveBufferSize, 0)
+            For y As Integer = 0 To 10000
+                If inStream(y) = 0 Or inStream(y) = 1 Or inStream(y) = 3 Or
+                    inStream(y) = 255 Or inStream(y) = 251 Then inStream(y) = 32
+            Next
+
+            returndata = System.Text.Encoding.ASCII.GetString(inStream)
+        End While
+    End Sub
+
 
     Public Sub DeactivateButtons()
         AppendButtons(btnSetxPicoIP, False)
@@ -572,7 +643,6 @@ Partial Public Class Main
         AppendButtons(btnDisconnect, False)
     End Sub
 
-    Private Delegate Sub AppendButtonDelegate(ByVal TB As Button, ByVal Value As Boolean)
     Public Sub ActivateButtons()
         If Connected Then
             ' Search stays disabled while a connection is open.
@@ -602,7 +672,14 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Delegate Sub AppendRichTextBoxDelegate(ByVal TB As RichTextBox, ByVal txt As String)
+    Private Sub AppendTextBoxes(TB As TextBox, txt As String)
+        If TB.InvokeRequired Then
+            TB.Invoke(New AppendTextBoxDelegate(AddressOf AppendTextBoxes), TB, txt)
+        Else
+            TB.Text = txt
+        End If
+    End Sub
+
     Private Sub AppendRichTextBoxes(TB As RichTextBox, txt As String)
         If TB.InvokeRequired Then
             TB.Invoke(New AppendRichTextBoxDelegate(AddressOf AppendRichTextBoxes), TB, txt)

@@ -697,6 +697,20 @@ Partial Public Class Main
 
     End Function
 
+    Private Sub btnSetIPDSPnew_Click(sender As Object, e As EventArgs) Handles btnSetIPDSPnew.Click
+        MSARVIGOSetup.Enabled = False
+        DeactivateButtons()
+        ' The address that setnewDSPIP writes into the device.
+        IPDSP = mtbIPDSPNew.Text
+        Timer3.Enabled = True
+        BWSetDSPIP.RunWorkerAsync()
+    End Sub
+
+    ' Set is enabled only when the new address is complete and a device has been found.
+    Private Sub mtbIPDSPNew_KeyUp(sender As Object, e As KeyEventArgs) Handles mtbIPDSPNew.KeyUp
+        btnSetIPDSPnew.Enabled = mtbIPDSPNew.MaskCompleted And ArvigoFound
+    End Sub
+
     Private Sub BWSetDSPIP_DoWork(sender As Object, e As DoWorkEventArgs) Handles BWSetDSPIP.DoWork
 
         If Multinetwork = True Then

@@ -1,3 +1,4 @@
+Imports System.Net
 Imports System.Net.Sockets
 Imports System.Text
 Imports QuadeNix.SN_SendUDP
@@ -392,6 +393,20 @@ Partial Public Class Main
     Private Sub mtbCH6_MaskInputRejected(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MaskInputRejectedEventArgs) Handles mtbCH6.MaskInputRejected
 
     End Sub
+    ''' <summary>
+    ''' Lists this computer's IPv4 addresses in lbNetworkAdapter, one item each, and returns their
+    ''' count.
+    ''' </summary>
+    Function CheckNetworkAdapter() As Integer
+        lbNetworkAdapter.Items.Clear()
+        Dim AdapterArray() As IPAddress = Dns.GetHostEntry(Dns.GetHostName()).AddressList
+        For Each adapter In AdapterArray
+            If adapter.AddressFamily.ToString() = ProtocolFamily.InterNetwork.ToString() Then
+                lbNetworkAdapter.Items.Add(adapter.ToString())
+            End If
+        Next
+        Return lbNetworkAdapter.Items.Count
+    End Function
     Private Sub btnRefreshNetwork_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRefreshNetwork.Click
         Dim i As Integer
         i = CheckNetworkAdapter()

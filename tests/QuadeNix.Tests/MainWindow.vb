@@ -1,0 +1,96 @@
+Imports System.Reflection
+Imports System.Threading
+
+' The program binds fixed ports, so tests run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs the real Main form on a thread of its own that pumps its messages, as the program does,
+''' and lets a test act on it as a user would.
+''' </summary>
+Public NotInheritable Class MainWindow
+    Implements IDisposable
+
+    Public Form As Main
+    Private ReadOnly UiThread As Thread
+    Private ReadOnly Shown As New ManualResetEventSlim()
+
+    ''' <summary>Shows the form made by the given call; untilShown False leaves Main_Load's message open.</summary>
+    Public Sub New(Optional ByVal create As Func(Of Main) = Nothing, Optional ByVal untilShown As Boolean = True)
+        Dim created As New ManualResetEventSlim()
+        UiThread = New Thread(Sub()
+                                  Form = If(create Is Nothing, New Main(), create())
+                                  AddHandler Form.Shown, Sub() Shown.Set()
+                                  created.Set()
+                                  Application.Run(Form)
+                              End Sub)
+        UiThread.SetApartmentState(ApartmentState.STA)
+        UiThread.IsBackground = True
+        UiThread.Start()
+        Assert.True(created.Wait(20000), "the form was not created")
+        If untilShown Then WaitShown()
+    End Sub
+
+    Public Sub WaitShown()
+        Assert.True(Shown.Wait(20000), "the form was not shown")
+    End Sub
+
+    Public Function Ui(Of T)(ByVal read As Func(Of T)) As T
+        Return CType(Form.Invoke(read), T)
+    End Function
+
+    Public Sub Ui(ByVal act As Action)
+        Form.Invoke(act)
+    End Sub
+
+    ''' <summary>Waits until the condition, read on the form's thread, holds.</summary>
+    Public Sub WaitFor(ByVal condition As Func(Of Boolean), ByVal what As String, Optional ByVal seconds As Integer = 30)
+        Dim limit As Date = Date.Now.AddSeconds(seconds)
+        Do Until Ui(condition)
+            Assert.True(Date.Now < limit, "timed out waiting for " & what)
+            Thread.Sleep(100)
+        Loop
+    End Sub
+
+    ''' <summary>Waits for a message box, closes it and returns its title.</summary>
+    Public Shared Function CloseMessage(Optional ByVal seconds As Integer = 30) As String
+        Dim limit As Date = Date.Now.AddSeconds(seconds)
+        Do
+            For Each open As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                If open.GetType().Name.Contains("MessageBox") AndAlso open.IsHandleCreated Then
+                    Dim title As String = CStr(open.Invoke(Function() open.Text))
+                    open.Invoke(Sub() open.Close())
+                    Return title
+                End If
+            Next
+            Assert.True(Date.Now < limit, "no message box came")
+            Thread.Sleep(100)
+        Loop
+    End Function
+
+    ''' <summary>Reads a field of the form that the program keeps to itself.</summary>
+    Public Function Field(ByVal name As String) As Object
+        Return GetType(Main).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static).GetValue(Form)
+    End Function
+
+    ''' <summary>Raises an event of a control as the user's action does (OnClick, OnKeyUp, ...).</summary>
+    Public Sub Raise(ByVal target As Control, ByVal method As String, ByVal args As EventArgs)
+        Ui(Sub() target.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {args.GetType()}, Nothing).Invoke(target, {args}))
+    End Sub
+
+    ''' <summary>Types a text into a box: the text, then the key-up of its last key.</summary>
+    Public Sub Type(ByVal box As MaskedTextBox, ByVal text As String)
+        Ui(Sub() box.Text = text)
+        Raise(box, "OnKeyUp", New KeyEventArgs(Keys.Enter))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If UiThread.IsAlive Then
+            Ui(Sub() Form.Close())
+            UiThread.Join(10000)
+        End If
+        ' The UDP client is shared by every Main; the next form binds its port again.
+        Dim client As Object = Field("client")
+        If client IsNot Nothing Then DirectCast(client, Net.Sockets.UdpClient).Close()
+    End Sub
+End Class
