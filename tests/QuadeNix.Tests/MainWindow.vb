@@ -1,5 +1,6 @@
 Imports System.Reflection
 Imports System.Threading
+Imports System.Diagnostics
 
 ' The program binds fixed ports, so tests run one at a time.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -43,6 +44,11 @@ Public NotInheritable Class MainWindow
         Form.Invoke(act)
     End Sub
 
+    ''' <summary>Clicks a button or menu as the user does, without waiting for what it starts.</summary>
+    Public Sub Click(ByVal target As Object)
+        Form.BeginInvoke(New Action(Sub() CallByName(target, "PerformClick", CallType.Method)))
+    End Sub
+
     ''' <summary>Waits until the condition, read on the form's thread, holds.</summary>
     Public Sub WaitFor(ByVal condition As Func(Of Boolean), ByVal what As String, Optional ByVal seconds As Integer = 30)
         Dim limit As Date = Date.Now.AddSeconds(seconds)
@@ -83,6 +89,20 @@ Public NotInheritable Class MainWindow
         Ui(Sub() box.Text = text)
         Raise(box, "OnKeyUp", New KeyEventArgs(Keys.Enter))
     End Sub
+
+    ''' <summary>Runs a shell command in the computer's namespace, as root.</summary>
+    Public Shared Sub Shell(ByVal command As String)
+        Using run As Process = Process.Start(New ProcessStartInfo("/bin/sh", "-c """ & command & """") With {.UseShellExecute = False})
+            run.WaitForExit()
+        End Using
+    End Sub
+
+    ''' <summary>What the device stand-in has printed so far.</summary>
+    Public Shared Function DeviceLog() As String
+        Using reader As New IO.StreamReader(New IO.FileStream(Environment.GetEnvironmentVariable("ELRINIX_DEVICE_LOG"), IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite))
+            Return reader.ReadToEnd()
+        End Using
+    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If UiThread.IsAlive Then
