@@ -6,28 +6,42 @@ Imports System.Diagnostics
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Runs the real Main form on a thread of its own that pumps its messages, as the program does,
+''' Shows the real Main form on one thread that pumps messages for every test, as the program's
+''' one UI thread does (Mono posts every BackgroundWorker completion to the first such thread),
 ''' and lets a test act on it as a user would.
 ''' </summary>
 Public NotInheritable Class MainWindow
     Implements IDisposable
 
+    Private Shared ReadOnly Host As Control = StartUiThread()
     Public Form As Main
-    Private ReadOnly UiThread As Thread
     Private ReadOnly Shown As New ManualResetEventSlim()
+
+    Private Shared Function StartUiThread() As Control
+        Dim made As Control = Nothing
+        Dim ready As New ManualResetEventSlim()
+        Dim pump As New Thread(Sub()
+                                   made = New Control()
+                                   made.CreateControl()
+                                   ready.Set()
+                                   Application.Run()
+                               End Sub)
+        pump.SetApartmentState(ApartmentState.STA)
+        pump.IsBackground = True
+        pump.Start()
+        ready.Wait()
+        Return made
+    End Function
 
     ''' <summary>Shows the form made by the given call; untilShown False leaves Main_Load's message open.</summary>
     Public Sub New(Optional ByVal create As Func(Of Main) = Nothing, Optional ByVal untilShown As Boolean = True)
         Dim created As New ManualResetEventSlim()
-        UiThread = New Thread(Sub()
-                                  Form = If(create Is Nothing, New Main(), create())
-                                  AddHandler Form.Shown, Sub() Shown.Set()
-                                  created.Set()
-                                  Application.Run(Form)
-                              End Sub)
-        UiThread.SetApartmentState(ApartmentState.STA)
-        UiThread.IsBackground = True
-        UiThread.Start()
+        Host.BeginInvoke(New Action(Sub()
+                                        Form = If(create Is Nothing, New Main(), create())
+                                        AddHandler Form.Shown, Sub() Shown.Set()
+                                        created.Set()
+                                        Form.Show()
+                                    End Sub))
         Assert.True(created.Wait(20000), "the form was not created")
         If untilShown Then WaitShown()
     End Sub
@@ -105,10 +119,7 @@ Public NotInheritable Class MainWindow
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If UiThread.IsAlive Then
-            Ui(Sub() Form.Close())
-            UiThread.Join(10000)
-        End If
+        Ui(Sub() Form.Close())
         ' The UDP client is shared by every Main; the next form binds its port again.
         Dim client As Object = Field("client")
         If client IsNot Nothing Then DirectCast(client, Net.Sockets.UdpClient).Close()
