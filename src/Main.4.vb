@@ -43,6 +43,37 @@ Partial Public Class Main
     End Sub
 
 
+    'Theardworker to get the settings, as the send button does
+    Private Sub btnGetSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetSettings.Click
+        DeactivateButtons()
+        Timer2.Enabled = True
+        BWClient.RunWorkerAsync()
+    End Sub
+
+    Private Sub BWClient_DoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs) Handles BWClient.DoWork
+        ConvertandSendUDP(GetAll)
+        ' The answer holds one KEY=value line for each setting, each ending with CR.
+        Dim Lines() As String = Split(answer, vbCr)
+        For Each Line As String In Lines
+            Dim Parts() As String = Split(Line, "=", 2)
+            If Parts.Length = 2 Then
+                Select Case Parts(0)
+                    Case "VID" : AppendMaskedTextBoxes(mtbVID, Parts(1))
+                    Case "SID" : AppendMaskedTextBoxes(mtbSSID, Parts(1))
+                    Case "1CN" : AppendMaskedTextBoxes(mtbCH1, Parts(1))
+                    Case "2CN" : AppendMaskedTextBoxes(mtbCH2, Parts(1))
+                    Case "3CN" : AppendMaskedTextBoxes(mtbCH3, Parts(1))
+                    Case "4CN" : AppendMaskedTextBoxes(mtbCH4, Parts(1))
+                    Case "5CN" : AppendMaskedTextBoxes(mtbCH5, Parts(1))
+                    Case "6CN" : AppendMaskedTextBoxes(mtbCH6, Parts(1))
+                    Case "7CN" : AppendMaskedTextBoxes(mtbCH7, Parts(1))
+                    Case "8CN" : AppendMaskedTextBoxes(mtbCH8, Parts(1))
+                    Case "CC" : AppendComboBoxes(cbChannel, Convert.ToInt32(Parts(1)) - 1)
+                End Select
+            End If
+        Next
+    End Sub
+
     Private Sub BWClient_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs) Handles BWClient.RunWorkerCompleted
         ' Stops the progress timer and resets the shared time counter that Timer1 and Timer2 both
         ' use.
@@ -334,6 +365,14 @@ Partial Public Class Main
         IPArvigo = Microsoft.VisualBasic.Left$(a, 15)
 
         IPArvigo = Replace(IPArvigo, " ", "")
+    End Sub
+
+    ' The hidden address box: a complete address becomes IPArvigo, each part as the number it is,
+    ' since the mask keeps leading zeros that an address must not carry.
+    Private Sub mtbIPArvigo_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs) Handles mtbIPArvigo.KeyUp
+        If mtbIPArvigo.MaskCompleted Then
+            IPArvigo = String.Join(".", Array.ConvertAll(Split(mtbIPArvigo.Text, "."), Function(Part) Convert.ToInt32(Part).ToString()))
+        End If
     End Sub
 
 #End Region
@@ -677,6 +716,22 @@ Partial Public Class Main
             TB.Invoke(New AppendTextBoxDelegate(AddressOf AppendTextBoxes), TB, txt)
         Else
             TB.Text = txt
+        End If
+    End Sub
+
+    Private Sub AppendMaskedTextBoxes(MTB As MaskedTextBox, txt As String)
+        If MTB.InvokeRequired Then
+            MTB.Invoke(New AppendMaskedTextBoxDelegate(AddressOf AppendMaskedTextBoxes), MTB, txt)
+        Else
+            MTB.Text = txt
+        End If
+    End Sub
+
+    Private Sub AppendComboBoxes(TB As ComboBox, Nr As Integer)
+        If TB.InvokeRequired Then
+            TB.Invoke(New AppendComboBoxDelegate(AddressOf AppendComboBoxes), TB, Nr)
+        Else
+            TB.SelectedIndex = Nr
         End If
     End Sub
 

@@ -15,11 +15,11 @@ Partial Public Class Main
         Dim StringAllValid As String = ""
         Dim AllValidChecked As Short = 0
 
-        ' n = SelectedIndex + 1 faders are in use. Flags AllValid(2) through AllValid(n + 2) are
-        ' counted, and at least n must be True. SelectedIndex 3 gives n = 4, checks indexes 2 to 6
-        ' and needs four. AllValid must have at least SelectedIndex + 4 entries.
+        ' n = SelectedIndex + 1 faders are in use. Flags AllValid(2) through AllValid(n + 1) are
+        ' counted, and all n must be True. SelectedIndex 3 gives n = 4, checks indexes 2 to 5
+        ' and needs four. AllValid must have at least SelectedIndex + 3 entries.
         AllValidChecked = cbChannel.SelectedIndex + 1
-        For index As Integer = 2 To AllValidChecked + 2
+        For index As Integer = 2 To AllValidChecked + 1
             If AllValid(index) = True Then
                 StringAllValid &= "1"
             End If

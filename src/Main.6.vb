@@ -169,6 +169,10 @@ Partial Public Class Main
         Check_mtbSSID()
     End Sub
 
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        Inhaltüberprüfen()
+    End Sub
+
     Private Sub Inhaltüberprüfen()
         Check_mtbF1CID()
         Check_mtbF2CID()

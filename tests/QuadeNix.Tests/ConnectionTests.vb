@@ -28,7 +28,7 @@ Public Class ConnectionTests
     End Sub
 
     ''' <summary>Disconnect: the device's earlier remote address is written back.</summary>
-    Public Shared Sub Disconnect(ByVal window As MainWindow)
+    Private Shared Sub Disconnect(ByVal window As MainWindow)
         window.Click(window.Form.btnDisconnect)
         window.WaitFor(Function() window.Form.btnConnect.Enabled AndAlso window.Form.MSNetworkSetup.Enabled, "the disconnect", 60)
         Assert.Contains("10001: &set0:", MainWindow.DeviceLog())
@@ -104,7 +104,6 @@ Public Class ConnectionTests
             window.Click(window.Form.btnGetFWVersion)
             window.WaitFor(Function() window.Form.tbFWVersion.Text <> "", "the firmware version")
             Assert.Equal("SS=ELRINIX,Typ=ARVIGO,Ver=1.00.62,", window.Ui(Function() window.Form.tbFWVersion.Text))
-            Disconnect(window)
         End Using
     End Sub
 
@@ -117,7 +116,6 @@ Public Class ConnectionTests
             window.WaitFor(Function() window.Form.btnIdentify.Enabled, "the countdown", 60)
             Dim sent As String = MainWindow.DeviceLog().Substring(before)
             Assert.Matches("identify(.|\n)*10001: NAK (.|\n)*10001: &set1:", sent)
-            Disconnect(window)
         End Using
     End Sub
 

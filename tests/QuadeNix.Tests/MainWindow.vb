@@ -119,6 +119,11 @@ Public NotInheritable Class MainWindow
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        ' A connected device gets its earlier remote address back, for the next test.
+        If CBool(Field("Connected")) AndAlso Ui(Function() Form.btnDisconnect.Enabled) Then
+            Click(Form.btnDisconnect)
+            WaitFor(Function() Form.btnConnect.Enabled, "the disconnect", 60)
+        End If
         Ui(Sub() Form.Close())
         ' The UDP client is shared by every Main; the next form binds its port again.
         Dim client As Object = Field("client")
