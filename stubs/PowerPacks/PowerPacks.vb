@@ -2,38 +2,37 @@
 ' package registry serves. It holds only the members that the QuadeNix designer code uses.
 Imports System.Collections.Generic
 Imports System.Drawing
-Imports System.Drawing.Drawing2D
 Imports System.Windows.Forms
 
 Namespace Global.Microsoft.VisualBasic.PowerPacks
 
     ''' <summary>
-    ''' A control that draws its visible shapes. Its region is the area of those shapes alone, so
-    ''' it hides nothing that lies behind it.
+    ''' Holds the shapes of a form. When it is created, each visible line gets a window of its own,
+    ''' the box the line covers, in the container's place among its parent's controls, and the
+    ''' container shrinks to nothing (Mono does not clip a child window to a region). So a level or
+    ''' upright line hides nothing that lies behind it; a slanted one hides its box.
     ''' </summary>
     Public Class ShapeContainer
         Inherits UserControl
 
         Public ReadOnly Property Shapes As New ShapeCollection()
 
-        Protected Overrides Sub OnHandleCreated(ByVal e As EventArgs)
-            MyBase.OnHandleCreated(e)
-            Dim area As New Region(Rectangle.Empty)
-            For Each line As LineShape In Shapes
-                If line.Visible Then area.Union(line.Outline())
-            Next
-            Region = area
+        Protected Overrides Sub OnCreateControl()
+            MyBase.OnCreateControl()
+            ' Once the parent has made all its windows, so that the order holds.
+            BeginInvoke(New MethodInvoker(AddressOf PlaceLines))
         End Sub
 
-        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-            MyBase.OnPaint(e)
+        Private Sub PlaceLines()
+            Dim place As Integer = Parent.Controls.GetChildIndex(Me)
             For Each line As LineShape In Shapes
                 If line.Visible Then
-                    Using pen As New Pen(line.BorderColor, line.BorderWidth)
-                        e.Graphics.DrawLine(pen, line.X1, line.Y1, line.X2, line.Y2)
-                    End Using
+                    Dim drawn As New LineWindow(line, Location)
+                    Parent.Controls.Add(drawn)
+                    Parent.Controls.SetChildIndex(drawn, place)
                 End If
             Next
+            Size = Size.Empty
         End Sub
     End Class
 
@@ -57,17 +56,30 @@ Namespace Global.Microsoft.VisualBasic.PowerPacks
         Public Property Y1 As Integer
         Public Property X2 As Integer
         Public Property Y2 As Integer
+    End Class
 
-        ''' <summary>The area the line covers when drawn in its width.</summary>
-        Friend Function Outline() As GraphicsPath
-            Dim length As Double = Math.Max(1, Math.Sqrt((X2 - X1) ^ 2 + (Y2 - Y1) ^ 2))
-            Dim dx As Single = CSng((X2 - X1) / length * (BorderWidth + 1) / 2)
-            Dim dy As Single = CSng((Y2 - Y1) / length * (BorderWidth + 1) / 2)
-            Dim path As New GraphicsPath()
-            path.AddPolygon(New PointF() {New PointF(X1 - dx + dy, Y1 - dy - dx), New PointF(X2 + dx + dy, Y2 + dy - dx),
-                                          New PointF(X2 + dx - dy, Y2 + dy + dx), New PointF(X1 - dx - dy, Y1 - dy + dx)})
-            Return path
-        End Function
+    ''' <summary>The window that draws one line, over the box the line covers in its width.</summary>
+    Friend Class LineWindow
+        Inherits Control
+
+        Private ReadOnly Line As LineShape
+        ' The line's top left corner, less half its width, in the container.
+        Private ReadOnly Origin As Point
+
+        Friend Sub New(ByVal line As LineShape, ByVal offset As Point)
+            Me.Line = line
+            Origin = New Point(Math.Min(line.X1, line.X2) - line.BorderWidth \ 2, Math.Min(line.Y1, line.Y2) - line.BorderWidth \ 2)
+            SetStyle(ControlStyles.SupportsTransparentBackColor, True)
+            BackColor = Color.Transparent
+            Bounds = New Rectangle(Origin.X + offset.X, Origin.Y + offset.Y, Math.Abs(line.X2 - line.X1) + line.BorderWidth, Math.Abs(line.Y2 - line.Y1) + line.BorderWidth)
+            Anchor = line.Anchor
+        End Sub
+
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            Using pen As New Pen(Line.BorderColor, Line.BorderWidth)
+                e.Graphics.DrawLine(pen, Line.X1 - Origin.X, Line.Y1 - Origin.Y, Line.X2 - Origin.X, Line.Y2 - Origin.Y)
+            End Using
+        End Sub
     End Class
 
 End Namespace

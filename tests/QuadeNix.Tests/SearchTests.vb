@@ -48,7 +48,11 @@ Public Class SearchTests
             window.Type(window.Form.mtbIPxPicoNew, "198.051.100")
             Assert.False(window.Ui(Function() window.Form.btnSetxPicoIP.Enabled))
             MoveDevice(window, "198.051.100.021", "198.51.100.21 ")
-            MoveDevice(window, "198.051.100.020", "198.51.100.20 ")
+            ' The hidden "Set ARVIGO IP" group moves it back through the same Set.
+            window.Type(window.Form.mtbIPArvigoNew, "198.051.100.020")
+            Assert.True(window.Ui(Function() window.Form.btnSetIPArvigo.Enabled))
+            window.Raise(window.Form.btnSetIPArvigo, "OnClick", EventArgs.Empty)
+            Assert.StartsWith("198.51.100.20 ", window.Ui(Function() CStr(window.Form.lbARVIGO.Items(0))))
         End Using
     End Sub
 
