@@ -43,7 +43,7 @@ Partial Public Class Main
     End Sub
 
 
-    'Theardworker to get the settings, as the send button does
+    'Threadworker to get the settings, as the send button has one to send them
     Private Sub btnGetSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetSettings.Click
         DeactivateButtons()
         Timer2.Enabled = True
