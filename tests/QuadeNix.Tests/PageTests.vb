@@ -22,8 +22,7 @@ Public Class PageTests
                 Assert.False(window.Ui(Function() window.Form.btnConnect.Visible))
                 Assert.Equal({"198.51.100.1", "198.51.100.2"}, window.Ui(Function() window.Form.lbNetworkAdapter.Items.Cast(Of String)().OrderBy(Function(a) a).ToArray()))
                 window.Ui(Sub() window.Form.lbNetworkAdapter.SelectedItem = "198.51.100.2")
-                window.Click(window.Form.btnSearchArvigo)
-                window.WaitFor(Function() window.Form.lbARVIGO.Items.Count = 1, "the device list")
+                ConnectionTests.Search(window)
                 Assert.Contains("search from 198.51.100.2:", MainWindow.DeviceLog())
                 Assert.True(window.Ui(Function() window.Form.btnConnect.Enabled))
                 ' The ELRINIX setup page brings back what the start hid.

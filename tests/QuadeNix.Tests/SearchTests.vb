@@ -43,8 +43,7 @@ Public Class SearchTests
             ' No device found yet: a complete address does not enable Set.
             window.Type(window.Form.mtbIPxPicoNew, "198.051.100.021")
             Assert.False(window.Ui(Function() window.Form.btnSetxPicoIP.Enabled))
-            window.Click(window.Form.btnSearchArvigo)
-            window.WaitFor(Function() window.Form.lbARVIGO.Items.Count = 1, "the device list")
+            ConnectionTests.Search(window)
             window.Type(window.Form.mtbIPxPicoNew, "198.051.100")
             Assert.False(window.Ui(Function() window.Form.btnSetxPicoIP.Enabled))
             MoveDevice(window, "198.051.100.021", "198.51.100.21 ")
