@@ -87,6 +87,16 @@ Module Program
 
 #Region "TCP 9999: setup menu"
     Private Sub SetupSession(ByVal session As TcpClient)
+        ' A client that has gone before its session is served ends that session only.
+        Try
+            Serve(session)
+        Catch ex As Exception When TypeOf ex Is IO.IOException OrElse TypeOf ex Is SocketException
+            Console.WriteLine("9999: session dropped, " & ex.Message)
+            session.Close()
+        End Try
+    End Sub
+
+    Private Sub Serve(ByVal session As TcpClient)
         Dim stream As NetworkStream = session.GetStream()
         Console.WriteLine("9999: session from " & session.Client.RemoteEndPoint.ToString())
         Dim values As Integer()
