@@ -235,11 +235,6 @@ Partial Public Class Main
 
     'Set IP of xPico
     Private Sub btnSetxPicoIP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetxPicoIP.Click
-        MSARVIGOSetup.Enabled = False
-        pbProgressBar.Value = 0
-        DeactivateButtons()
-        receivePoint = New IPEndPoint(IPAddress.Any, 30718)
-        Client = New UdpClient(30718)
         Dim sendBytes As [Byte]() = New Byte(19) {0, 0, 0, 252, 73, 80, 45, 83, 69, 84, 85, 80, 0, 0, 0, 0, 0, 0, 0, 0}
         Dim Part1, Part2, Part3, Part4 As Integer
         Dim PartA, PartB As Integer
@@ -265,13 +260,19 @@ Partial Public Class Main
         PartA = (Convert.ToInt32(Parts(0), 16))
         PartB = (Convert.ToInt32(Parts(1), 16))
         ' Convert.ToByte throws an OverflowException for any octet above 255, and Convert.ToInt32
-        ' throws on an empty mask part. Both happen before anything is sent.
+        ' throws on an empty mask part. Both happen before the port is bound and the buttons are
+        ' disabled, so a wrong address leaves both as they were.
         A = Convert.ToByte(Part1)
         B = Convert.ToByte(Part2)
         C = Convert.ToByte(Part3)
         D = Convert.ToByte(Part4)
         IA = Convert.ToByte(PartA)
         IB = Convert.ToByte(PartB)
+        MSARVIGOSetup.Enabled = False
+        pbProgressBar.Value = 0
+        DeactivateButtons()
+        receivePoint = New IPEndPoint(IPAddress.Any, 30718)
+        Client = New UdpClient(30718)
         sendBytes(14) = IA
         sendBytes(15) = IB
         sendBytes(16) = A
@@ -409,6 +410,7 @@ Partial Public Class Main
         End Try
     End Sub
     Private Sub BWClientSend_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs) Handles BWClientSend.RunWorkerCompleted
+        If e.Error IsNot Nothing Then MsgBox("An Error occured, please try it again.", MsgBoxStyle.Critical, "Error")
         ActivateButtons()
         BWClientSend.CancelAsync()
     End Sub
@@ -448,8 +450,9 @@ Partial Public Class Main
             e.DrawBackground()
             If (e.State And DrawItemState.Selected) = DrawItemState.Selected Then
 
-                Dim foreBrush As New SolidBrush(Color.FromArgb(0, 97, 125)) ' FF00617D
-                e.Graphics.FillRectangle(foreBrush, e.Bounds)
+                Using foreBrush As New SolidBrush(Color.FromArgb(0, 97, 125)) ' FF00617D
+                    e.Graphics.FillRectangle(foreBrush, e.Bounds)
+                End Using
             End If
             Using brush As New SolidBrush(e.ForeColor)
                 If e.Index <> -1 Then
@@ -617,7 +620,8 @@ Partial Public Class Main
                 returndata = System.Text.Encoding.ASCII.GetString(inStream)
             End While
             ' The socket is closed before the octets are joined. An exception anywhere above skips
-            ' the close and the address update; the catch only re-enables the buttons.
+            ' the address update; the catch closes the socket, tells the user and re-enables the
+            ' buttons.
             tnSocket.Close()
 
             For x As Integer = 0 To 3
@@ -633,6 +637,8 @@ Partial Public Class Main
                 System.Threading.Thread.Sleep(100)
             Next
         Catch ex As Exception
+            tnSocket.Close()
+            MsgBox("An Error occured, please try it again.", MsgBoxStyle.Critical, "Error")
             ActivateButtons()
         End Try
     End Sub

@@ -215,8 +215,9 @@ Partial Public Class Main
         e.DrawBackground()
         ' The highlight is filled before the text is drawn, so the item stays readable on it.
         If (e.State And DrawItemState.Selected) = DrawItemState.Selected Then
-            Dim brush As System.Drawing.Brush = New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(0, 97, 125))
-            e.Graphics.FillRectangle(brush, e.Bounds)
+            Using brush As System.Drawing.Brush = New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(0, 97, 125))
+                e.Graphics.FillRectangle(brush, e.Bounds)
+            End Using
         End If
         Using brush As System.Drawing.SolidBrush = New System.Drawing.SolidBrush(e.ForeColor)
             ' Index is -1 when the list has no items, and drawing is skipped then.
@@ -476,7 +477,7 @@ Partial Public Class Main
 
     End Sub
 
-    Public Function setnewDSPIP()
+    Public Function setnewDSPIP(Optional ByVal Tries As Integer = 3)
 
         Dim ipArray() As String
         Dim stringStart As Integer
@@ -516,18 +517,20 @@ Partial Public Class Main
                     End If
                 Next
 
-                ' returndata is replaced on each read, so only the last chunk received survives.
-                ' That chunk is decoded over the whole buffer, including bytes left from earlier
-                ' reads.
-                returndata = System.Text.Encoding.ASCII.GetString(inStream)
+                ' Each chunk is added to returndata, so a marker in an earlier chunk is kept. Every
+                ' chunk is decoded over the whole buffer, including bytes left from earlier reads.
+                returndata &= System.Text.Encoding.ASCII.GetString(inStream)
 
             End While
 
             stringStart = InStr(returndata, "Remote IP Adr: ")
-            ' Without the marker the menu is taken as not yet open, and the whole exchange is
-            ' repeated from the connect. This call then carries on with its own steps.
+            ' Without the marker the menu is taken as not yet open: this session is closed and the
+            ' whole exchange is repeated from the connect, Tries times at the most, and the
+            ' repeat's result is this call's.
             If stringStart = 0 Then         'open work item is not open, open work item again
-                setnewDSPIP()
+                If Tries = 1 Then Return False
+                tnSocket.Close()
+                Return setnewDSPIP(Tries - 1)
             Else                            'work item is already open
                 ' The device's earlier target is captured only while IPDSPchanged is False. A
                 ' later call that writes a new address therefore does not replace the value the
@@ -535,11 +538,10 @@ Partial Public Class Main
                 If IPDSPchanged = False Then
                     ' InStr is 1-based, so the address starts at 0-based index stringStart + 14,
                     ' just past the 15-character marker. A marker found at position 5 gives a
-                    ' start index of 19. The length passed is a position taken from IndexOf, so
-                    ' the slice may run beyond the address.
-                    IPDSPSetold = returndata.Substring(stringStart + 14, returndata.IndexOf(", P")).Trim
+                    ' start index of 19. The slice runs to the end of the text.
+                    IPDSPSetold = returndata.Substring(stringStart + 14).Trim
                     ' Keeping only the text before the first comma cuts the slice back to the bare
-                    ' address, whatever extra the previous line took.
+                    ' address.
                     IPDSPSetold = IPDSPSetold.Split(",")(0)
                 End If
             End If
@@ -726,10 +728,11 @@ Partial Public Class Main
                         ' IPDSPchanged is set first so setnewDSPIP does not replace IPDSPSetold
                         ' with the device's current target.
                         IPDSPchanged = True
-                        setnewDSPIP()
                         ' After the change, the newly written address becomes the one a disconnect
-                        ' restores.
-                        IPDSPSetold = IPDSP
+                        ' restores; an address that was not written does not.
+                        If setnewDSPIP() Then
+                            IPDSPSetold = IPDSP
+                        End If
 
                     Else
                         WrongAdapater = True
@@ -757,8 +760,9 @@ Partial Public Class Main
                     If IPArray(2) = IPArvigoArray(2) Then
                         WrongAdapater = False
                         IPDSPchanged = True
-                        setnewDSPIP()
-                        IPDSPSetold = IPDSP
+                        If setnewDSPIP() Then
+                            IPDSPSetold = IPDSP
+                        End If
 
                     Else
                         WrongAdapater = True
@@ -795,10 +799,12 @@ Partial Public Class Main
         pbProgressBar.Value = 0
         time = 0
         ' The port-9999 session opened by setnewDSPIP is closed here once the address change is
-        ' done.
-        tnSocket.Shutdown(System.Net.Sockets.SocketShutdown.Both)
-        tnSocket.Disconnect(True)
-        tnSocket.Close()
+        ' done. In the wrong range no session was opened.
+        If WrongAdapater = False Then
+            tnSocket.Shutdown(System.Net.Sockets.SocketShutdown.Both)
+            tnSocket.Disconnect(True)
+            tnSocket.Close()
+        End If
         MSARVIGOSetup.Enabled = True
 
     End Sub

@@ -52,7 +52,7 @@ Public Class ConnectionTests
     End Sub
 
     <Fact>
-    Public Sub GetInAnotherRangeGivesTheMessage()
+    Public Sub GetAndSetInAnotherRangeGiveTheMessage()
         Using window As New MainWindow()
             window.Click(window.Form.MSNetworkSetup)
             Search(window)
@@ -62,6 +62,11 @@ Public Class ConnectionTests
                 Assert.Equal("Wrong IP-range!", MainWindow.CloseMessage())
                 window.WaitFor(Function() window.Form.MSARVIGOSetup.Enabled, "Get to end")
                 Assert.Equal("", window.Ui(Function() window.Form.tbIPDSPSet.Text))
+                ' Set opens no session either, and ends as Get does.
+                window.Type(window.Form.mtbIPDSPNew, "198.051.100.077")
+                window.Click(window.Form.btnSetIPDSPnew)
+                Assert.Equal("Wrong IP-range!", MainWindow.CloseMessage())
+                window.WaitFor(Function() window.Form.MSARVIGOSetup.Enabled, "Set to end")
             Finally
                 SearchTests.MoveDevice(window, "198.051.100.020", "198.51.100.20 ")
             End Try
@@ -93,6 +98,17 @@ Public Class ConnectionTests
             Assert.Equal("SS=ELRINIX,Typ=ARVIGO,Ver=1.00.62,", window.Ui(Function() window.Form.tbFWVersion.Text))
             Disconnect(window)
             Assert.False(window.Ui(Function() window.Form.gbFWVersion.Visible OrElse window.Form.btnDisconnect.Enabled))
+            ' A device slow to open its menu: the setup session is opened again, once, and connects.
+            Dim device As String = Environment.GetEnvironmentVariable("ELRINIX_DEVICE_PID")
+            MainWindow.Shell("kill -STOP " & device)
+            Try
+                window.Click(window.Form.btnConnect)
+                Threading.Thread.Sleep(2000)
+            Finally
+                MainWindow.Shell("kill -CONT " & device)
+            End Try
+            window.WaitFor(Function() window.Form.btnDisconnect.Enabled, "the connection")
+            Assert.Equal("198.51.100.1:48630", SavedRemote())
         End Using
     End Sub
 

@@ -46,6 +46,10 @@ Public Class SearchTests
             ConnectionTests.Search(window)
             window.Type(window.Form.mtbIPxPicoNew, "198.051.100")
             Assert.False(window.Ui(Function() window.Form.btnSetxPicoIP.Enabled))
+            ' An octet above 255 throws before the port is taken and the buttons are disabled.
+            window.Type(window.Form.mtbIPxPicoNew, "198.051.100.300")
+            Assert.ThrowsAny(Of Exception)(Sub() window.Raise(window.Form.btnSetxPicoIP, "OnClick", EventArgs.Empty))
+            ConnectionTests.Search(window)
             MoveDevice(window, "198.051.100.021", "198.51.100.21 ")
             ' The hidden "Set ARVIGO IP" group moves it back through the same Set.
             window.Type(window.Form.mtbIPArvigoNew, "198.051.100.020")
