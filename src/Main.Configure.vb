@@ -1,7 +1,6 @@
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.Text
-Imports QuadeNix.SN_SendUDP
 
 
 Partial Public Class Main
@@ -105,7 +104,7 @@ Partial Public Class Main
         Dim RC As Boolean
         Dim Request() As String
         ' Only the text before the first carriage return is evaluated.
-        Request = Split(answer, Chr(&HD))      'Split Nachricht in einzelne "Bausteine"
+        Request = Split(answer, vbCr)      'Split Nachricht in einzelne "Bausteine"
 
         'Format of a Message:           "CONTENT"&CRLF which means: Teile(0)=CONTENT  Teile(1)=vbCr (shown as empty line)
         'Answers in this function:      SS=ELRINIX, Typ=Reader or Controller, Ver=x.xx.xx,
