@@ -489,13 +489,13 @@ Partial Public Class Main
             SendCr9999()
 
             Command = "1" & vbCr
-            SendBytes = System.Text.Encoding.ASCII.GetBytes(CType(Command, String))
+            SendBytes = System.Text.Encoding.ASCII.GetBytes(Command)
 
-            tnSocket.Send(SendBytes, SendBytes.Length, 0)
+            tnSocket.Send(SendBytes, SendBytes.Length, SocketFlags.None)
             Thread.Sleep(200)
             returndata = ""
             While tnSocket.Available > 0
-                tnSocket.Receive(inStream, tnSocket.ReceiveBufferSize, 0)
+                tnSocket.Receive(inStream, tnSocket.ReceiveBufferSize, SocketFlags.None)
                 For y = 0 To 10000
                     ' Telnet control bytes (IAC 255, WILL 251) and 0, 1 and 3 are replaced with
                     ' spaces so the text search works. The loop reads indexes 0 to 10000, so
@@ -521,13 +521,13 @@ Partial Public Class Main
             DSPIP(0) = returndata.Substring((pos + 20), 3)
             'Send next command
             Command = vbCr
-            SendBytes = System.Text.Encoding.ASCII.GetBytes(CType(Command, String))
+            SendBytes = System.Text.Encoding.ASCII.GetBytes(Command)
 
-            tnSocket.Send(SendBytes, SendBytes.Length, 0)
+            tnSocket.Send(SendBytes, SendBytes.Length, SocketFlags.None)
             Thread.Sleep(200)
             returndata = ""
             While tnSocket.Available > 0
-                tnSocket.Receive(inStream, tnSocket.ReceiveBufferSize, 0)
+                tnSocket.Receive(inStream, tnSocket.ReceiveBufferSize, SocketFlags.None)
                 For y = 0 To 10000
                     If inStream(y) = 0 Or inStream(y) = 1 Or inStream(y) = 3 Or
                         inStream(y) = 255 Or inStream(y) = 251 Then inStream(y) = 32
@@ -542,13 +542,13 @@ Partial Public Class Main
             DSPIP(1) = returndata.Substring(2, 3)
             'Send next command
             Command = vbCr
-            SendBytes = System.Text.Encoding.ASCII.GetBytes(CType(Command, String))
+            SendBytes = System.Text.Encoding.ASCII.GetBytes(Command)
 
-            tnSocket.Send(SendBytes, SendBytes.Length, 0)
+            tnSocket.Send(SendBytes, SendBytes.Length, SocketFlags.None)
             Thread.Sleep(200)
             returndata = ""
             While tnSocket.Available > 0
-                tnSocket.Receive(inStream, tnSocket.ReceiveBufferSize, 0)
+                tnSocket.Receive(inStream, tnSocket.ReceiveBufferSize, SocketFlags.None)
                 For y = 0 To 10000
                     If inStream(y) = 0 Or inStream(y) = 1 Or inStream(y) = 3 Or
                         inStream(y) = 255 Or inStream(y) = 251 Then inStream(y) = 32
@@ -561,13 +561,13 @@ Partial Public Class Main
 
             'Send next command
             Command = vbCr
-            SendBytes = System.Text.Encoding.ASCII.GetBytes(CType(Command, String))
+            SendBytes = System.Text.Encoding.ASCII.GetBytes(Command)
 
-            tnSocket.Send(SendBytes, SendBytes.Length, 0)
+            tnSocket.Send(SendBytes, SendBytes.Length, SocketFlags.None)
             Thread.Sleep(200)
             returndata = ""
             While tnSocket.Available > 0
-                tnSocket.Receive(inStream, tnSocket.ReceiveBufferSize, 0)
+                tnSocket.Receive(inStream, tnSocket.ReceiveBufferSize, SocketFlags.None)
                 For y = 0 To 10000
                     If inStream(y) = 0 Or inStream(y) = 1 Or inStream(y) = 3 Or
                         inStream(y) = 255 Or inStream(y) = 251 Then inStream(y) = 32
@@ -579,13 +579,13 @@ Partial Public Class Main
 
             'Send next command
             Command = vbCr
-            SendBytes = System.Text.Encoding.ASCII.GetBytes(CType(Command, String))
+            SendBytes = System.Text.Encoding.ASCII.GetBytes(Command)
 
-            tnSocket.Send(SendBytes, SendBytes.Length, 0)
+            tnSocket.Send(SendBytes, SendBytes.Length, SocketFlags.None)
             Thread.Sleep(200)
             returndata = ""
             While tnSocket.Available > 0
-                tnSocket.Receive(inStream, tnSocket.ReceiveBufferSize, 0)
+                tnSocket.Receive(inStream, tnSocket.ReceiveBufferSize, SocketFlags.None)
                 For y = 0 To 10000
                     If inStream(y) = 0 Or inStream(y) = 1 Or inStream(y) = 3 Or
                         inStream(y) = 255 Or inStream(y) = 251 Then inStream(y) = 32
@@ -605,13 +605,13 @@ Partial Public Class Main
             Next
 
             Command = "8" & vbCr
-            SendBytes = System.Text.Encoding.ASCII.GetBytes(CType(Command, String))
+            SendBytes = System.Text.Encoding.ASCII.GetBytes(Command)
 
-            tnSocket.Send(SendBytes, SendBytes.Length, 0)
+            tnSocket.Send(SendBytes, SendBytes.Length, SocketFlags.None)
             Thread.Sleep(200)
             returndata = ""
             While tnSocket.Available > 0
-                tnSocket.Receive(inStream, tnSocket.ReceiveBufferSize, 0)
+                tnSocket.Receive(inStream, tnSocket.ReceiveBufferSize, SocketFlags.None)
                 For y = 0 To 10000
                     If inStream(y) = 0 Or inStream(y) = 1 Or inStream(y) = 3 Or
                         inStream(y) = 255 Or inStream(y) = 251 Then inStream(y) = 32
@@ -659,13 +659,13 @@ Partial Public Class Main
     ' Sends a CR on the setup session and reads the answer into returndata.
     Sub SendCr9999()
         Command = vbCr
-        SendBytes = System.Text.Encoding.ASCII.GetBytes(CType(Command, String))
+        SendBytes = System.Text.Encoding.ASCII.GetBytes(Command)
 
-        tnSocket.Send(SendBytes, SendBytes.Length, 0)
+        tnSocket.Send(SendBytes, SendBytes.Length, SocketFlags.None)
         Thread.Sleep(200)
         returndata = ""
         While tnSocket.Available > 0
-            tnSocket.Receive(inStream, tnSocket.ReceiveBufferSize, 0)
+            tnSocket.Receive(inStream, tnSocket.ReceiveBufferSize, SocketFlags.None)
             For y As Integer = 0 To 10000
                 If inStream(y) = 0 Or inStream(y) = 1 Or inStream(y) = 3 Or
                     inStream(y) = 255 Or inStream(y) = 251 Then inStream(y) = 32
