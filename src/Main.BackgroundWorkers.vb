@@ -409,8 +409,6 @@ Partial Public Class Main
     End Sub
 
     Private Sub BWConnect_DoWork(sender As Object, e As DoWorkEventArgs) Handles BWConnect.DoWork
-        Dim name As String = Dns.GetHostName
-
         ' IPDSP is the address written into the device, so setting it to this computer's address
         ' makes the device send here.
         IPDSP = IP
@@ -481,7 +479,6 @@ Partial Public Class Main
 
         Dim ipArray() As String
         Dim stringStart As Integer
-        ReDim ipArray(3)
 
         DeactivateButtons()
 
@@ -877,13 +874,8 @@ Partial Public Class Main
     Private Sub BWDisconnect_DoWork(sender As Object, e As DoWorkEventArgs) Handles BWDisconnect.DoWork
 
 
-        ' Both branches restore IPDSPSetold, which is the target read on connect or the address
-        ' set on the setup page.
-        If IPDSPchanged = True Then
-            IPDSP = IPDSPSetold
-        Else
-            IPDSP = IPDSPSetold
-        End If
+        ' IPDSPSetold is the target read on connect or the address set on the setup page.
+        IPDSP = IPDSPSetold
 
         ' The restore runs over the port-9999 session before the sockets are closed. client.Close
         ' then frees UDP port 48630 for the next connect.

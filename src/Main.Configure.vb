@@ -448,11 +448,9 @@ Partial Public Class Main
         Inherits System.Windows.Forms.ToolStripProfessionalRenderer
 
         Protected Overrides Sub OnRenderMenuItemBackground(ByVal e As System.Windows.Forms.ToolStripItemRenderEventArgs)
-            Dim colorValue As Long = RGB(0, 97, 125)
             Dim rc As New Rectangle(Point.Empty, e.Item.Size)
-            ' IIf evaluates both branches. Both give the same color, so selected and unselected
-            ' items are filled alike.
-            Dim fillColor As Color = IIf(e.Item.Selected, Color.FromArgb(0, 97, 125), Color.FromArgb(0, 97, 125))
+            ' Selected and unselected items are filled alike.
+            Dim fillColor As Color = Color.FromArgb(0, 97, 125)
 
             Using brush As New SolidBrush(fillColor)
                 e.Graphics.FillRectangle(brush, rc)

@@ -92,26 +92,17 @@ Partial Public Class Main
     End Sub
     Sub SearchArvigo()
         btnSearchArvigo.Enabled = False
-        Dim SendArvigo As [Byte]()
-        Dim Else1 As Boolean = True
         ' With Multinetwork on, the client binds to the chosen local IP so the broadcast leaves
         ' through that interface. Otherwise it listens on every interface.
         If Multinetwork Then ' Check the settings if Multinetwork is enabled
-            If Else1 Then
-                receivePoint = New IPEndPoint(IPAddress.Parse(IP), 30718)
-                Client = New UdpClient(receivePoint)
-                Else1 = False
-            End If
+            receivePoint = New IPEndPoint(IPAddress.Parse(IP), 30718)
+            Client = New UdpClient(receivePoint)
         Else
-            If Else1 Then
-                receivePoint = New IPEndPoint(IPAddress.Any, 30718)
-                Client = New UdpClient(30718)
-                Else1 = False
-            End If
+            receivePoint = New IPEndPoint(IPAddress.Any, 30718)
+            Client = New UdpClient(30718)
         End If
         Dim sendBytes As [Byte]() = New Byte() {0, 0, 0, 246}
-        SendArvigo = sendBytes
-        Client.Send(SendArvigo, SendArvigo.Length, "255.255.255.255", 30718)
+        Client.Send(sendBytes, sendBytes.Length, "255.255.255.255", 30718)
         ' Gives the modules 250 ms to reply before WaitForPackets reads what is queued.
         Thread.Sleep(250)
         WaitForPackets()
@@ -120,7 +111,6 @@ Partial Public Class Main
 
     Sub WaitForPackets()
         Dim receivedData As [Byte]()
-        Dim FirstPacket As Boolean = False
         Dim DataBlock As String() = New String(5) {}
         Dim NumberOfPackets As Int32
         Dim MacParts() As String
@@ -134,7 +124,6 @@ Partial Public Class Main
 
         Dim abc As Integer
         Dim DeviceList As String
-        Dim Length As Integer
         ' Reads until nothing is queued. The query's own 4-byte echo is passed over wherever it
         ' comes, and each 30-byte reply is stored at the next index, so the list starts at 1.
         While NumberOfPackets > 0
@@ -164,13 +153,11 @@ Partial Public Class Main
                 ' is the address.
                 MacParts = Split(IP_UDP(x), ":")
                 IP_UDP(x) = MacParts(0)
-                Length = IP_UDP(x).Length
                 ' Padding the address to 17 characters lines up the "MAC:" column.
                 ' lbArvigo_SelectedIndexChanged takes the first 15 characters, the longest IPv4
                 ' text, and strips the spaces to get the address back.
-                While Length < 17
+                While IP_UDP(x).Length < 17
                     IP_UDP(x) = IP_UDP(x) & " "
-                    Length = IP_UDP(x).Length
                 End While
             End If
             NumberOfPackets = Client.Available
@@ -192,8 +179,7 @@ Partial Public Class Main
         ' lines select that last item and remove it.
         XpicoDevices = Split(DeviceList, vbCr) 'Array die die Geräte pro Zeile enthält
         lbARVIGO.Items.AddRange(XpicoDevices)
-        NumberOfPackets = lbARVIGO.Items.Count - 1
-        lbARVIGO.SelectedIndex = NumberOfPackets
+        lbARVIGO.SelectedIndex = lbARVIGO.Items.Count - 1
         lbARVIGO.Items.Remove(lbARVIGO.SelectedItem)
         Client.Close()
 
@@ -236,8 +222,6 @@ Partial Public Class Main
     'Set IP of xPico
     Private Sub btnSetxPicoIP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetxPicoIP.Click
         Dim sendBytes As [Byte]() = New Byte(19) {0, 0, 0, 252, 73, 80, 45, 83, 69, 84, 85, 80, 0, 0, 0, 0, 0, 0, 0, 0}
-        Dim Part1, Part2, Part3, Part4 As Integer
-        Dim PartA, PartB As Integer
         Dim Struct As String
         Dim xPicoIPBytes() As String = Split(mtbIPxPicoNew.Text, ".")
         Dim Parts As String()
@@ -253,21 +237,15 @@ Partial Public Class Main
         ' that MAC ending.
         Struct = Microsoft.VisualBasic.Right$(Struct, 5)
         Parts = Split(Struct, ":")
-        Part1 = (Convert.ToInt32(xPicoIPBytes(0)))
-        Part2 = (Convert.ToInt32(xPicoIPBytes(1)))
-        Part3 = (Convert.ToInt32(xPicoIPBytes(2)))
-        Part4 = (Convert.ToInt32(xPicoIPBytes(3)))
-        PartA = (Convert.ToInt32(Parts(0), 16))
-        PartB = (Convert.ToInt32(Parts(1), 16))
-        ' Convert.ToByte throws an OverflowException for any octet above 255, and Convert.ToInt32
-        ' throws on an empty mask part. Both happen before the port is bound and the buttons are
-        ' disabled, so a wrong address leaves both as they were.
-        A = Convert.ToByte(Part1)
-        B = Convert.ToByte(Part2)
-        C = Convert.ToByte(Part3)
-        D = Convert.ToByte(Part4)
-        IA = Convert.ToByte(PartA)
-        IB = Convert.ToByte(PartB)
+        ' Convert.ToByte throws an OverflowException for any octet above 255, and a
+        ' FormatException on an empty mask part. Both happen before the port is bound and the
+        ' buttons are disabled, so a wrong address leaves both as they were.
+        A = Convert.ToByte(xPicoIPBytes(0))
+        B = Convert.ToByte(xPicoIPBytes(1))
+        C = Convert.ToByte(xPicoIPBytes(2))
+        D = Convert.ToByte(xPicoIPBytes(3))
+        IA = Convert.ToByte(Parts(0), 16)
+        IB = Convert.ToByte(Parts(1), 16)
         MSARVIGOSetup.Enabled = False
         pbProgressBar.Value = 0
         DeactivateButtons()
@@ -754,10 +732,8 @@ Partial Public Class Main
         Client = New UdpClient(30718)
 
 
-        Dim SendArvigo As [Byte]()
         Dim sendBytes As Byte() = {&H4E, &H41, &H4B, &HD}
-        SendArvigo = sendBytes
-        Client.Send(SendArvigo, SendArvigo.Length, "192.168.135.222", 10001)
+        Client.Send(sendBytes, sendBytes.Length, "192.168.135.222", 10001)
         Thread.Sleep(250)
         WaitForPackets()
     End Sub
@@ -768,13 +744,11 @@ Partial Public Class Main
     Private Sub SetupSettings()
         receivePoint = New IPEndPoint(IPAddress.Any, 48630)
         Client = New UdpClient(48630)
-        ' The three commands are sent in this order, each one waiting for its reply. Lines splits
-        ' the last reply at CR.
+        ' The three commands are sent in this order, each one waiting for its reply.
         ConvertandSendUDP(StartCommunication)
         ConvertandSendUDP(OpenSetup)
         ConvertandSendUDP(GetAll)
 
-        Dim Lines() As String = Split(answer, vbCr)
         Client.Close()
 
     End Sub
@@ -817,8 +791,6 @@ Partial Public Class Main
 
     Public Sub GetAnswer()
         Dim receivedData As [Byte]()
-        Dim FirstPacket As Boolean = False
-        Dim DataBlock As String() = New String(5) {}
         Dim NumberOfPackets As Int32
         Dim check As Integer
         NumberOfPackets = Client.Available
