@@ -242,16 +242,16 @@ Partial Public Class Main
             If IPArray(0) = IPArvigoArray(0) Then
                 If IPArray(1) = IPArvigoArray(1) Then
                     If IPArray(2) = IPArvigoArray(2) Then
-                        WrongAdapater = False
+                        WrongAdapter = False
                         getDSPIP()
                     Else
-                        WrongAdapater = True
+                        WrongAdapter = True
                     End If
                 Else
-                    WrongAdapater = True
+                    WrongAdapter = True
                 End If
             Else
-                WrongAdapater = True
+                WrongAdapter = True
             End If
 
         Else
@@ -268,21 +268,21 @@ Partial Public Class Main
             If IPArray(0) = IPArvigoArray(0) Then
                 If IPArray(1) = IPArvigoArray(1) Then
                     If IPArray(2) = IPArvigoArray(2) Then          'Wenn IP-Adressen in selben Bereich liegen
-                        WrongAdapater = False
+                        WrongAdapter = False
                         getDSPIP()
                     Else
-                        WrongAdapater = True
+                        WrongAdapter = True
                     End If
                 Else
-                    WrongAdapater = True
+                    WrongAdapter = True
                 End If
             Else
-                WrongAdapater = True
+                WrongAdapter = True
             End If
 
         End If
 
-        If WrongAdapater = True Then
+        If WrongAdapter = True Then
 
             If Multinetwork = True Then
                 MsgBox("The selected ARVIGO is either in the wrong IP-range or you've selected the wrong Network adapter.", MsgBoxStyle.Critical, "Wrong IP-range!")
@@ -340,19 +340,19 @@ Partial Public Class Main
             If IPArray(0) = IPArvigoArray(0) Then
                 If IPArray(1) = IPArvigoArray(1) Then
                     If IPArray(2) = IPArvigoArray(2) Then
-                        WrongAdapater = False
+                        WrongAdapter = False
                         ' TimerConnect starts only together with the worker, and the worker's
                         ' completion handler is what stops it.
                         TimerConnect.Enabled = True
                         BWConnect.RunWorkerAsync()
                     Else
-                        WrongAdapater = True
+                        WrongAdapter = True
                     End If
                 Else
-                    WrongAdapater = True
+                    WrongAdapter = True
                 End If
             Else
-                WrongAdapater = True
+                WrongAdapter = True
             End If
 
         Else
@@ -372,22 +372,22 @@ Partial Public Class Main
             If IPArray(0) = IPArvigoArray(0) Then
                 If IPArray(1) = IPArvigoArray(1) Then
                     If IPArray(2) = IPArvigoArray(2) Then
-                        WrongAdapater = False
+                        WrongAdapter = False
                         TimerConnect.Enabled = True
                         BWConnect.RunWorkerAsync()
                     Else
-                        WrongAdapater = True
+                        WrongAdapter = True
                     End If
                 Else
-                    WrongAdapater = True
+                    WrongAdapter = True
                 End If
             Else
-                WrongAdapater = True
+                WrongAdapter = True
             End If
 
         End If
 
-        If WrongAdapater = True Then
+        If WrongAdapter = True Then
 
             If Multinetwork = True Then
                 MsgBox("The selected ELRINIX is either in the wrong IP-range or you've selected the wrong Network adapter on the Network setup page.", MsgBoxStyle.Critical, "Wrong IP-range!")
@@ -397,7 +397,7 @@ Partial Public Class Main
 
             ControlBox = True
             MSNetworkSetup.Enabled = True
-            WrongAdapater = False
+            WrongAdapter = False
 
             btnSearchArvigo.Enabled = True
             lbARVIGO.Enabled = True
@@ -721,7 +721,7 @@ Partial Public Class Main
             If IPArray(0) = IPArvigoArray(0) Then
                 If IPArray(1) = IPArvigoArray(1) Then
                     If IPArray(2) = IPArvigoArray(2) Then
-                        WrongAdapater = False
+                        WrongAdapter = False
                         ' IPDSPchanged is set first so setnewDSPIP does not replace IPDSPSetold
                         ' with the device's current target.
                         IPDSPchanged = True
@@ -732,13 +732,13 @@ Partial Public Class Main
                         End If
 
                     Else
-                        WrongAdapater = True
+                        WrongAdapter = True
                     End If
                 Else
-                    WrongAdapater = True
+                    WrongAdapter = True
                 End If
             Else
-                WrongAdapater = True
+                WrongAdapter = True
             End If
 
         Else
@@ -755,25 +755,25 @@ Partial Public Class Main
             If IPArray(0) = IPArvigoArray(0) Then
                 If IPArray(1) = IPArvigoArray(1) Then
                     If IPArray(2) = IPArvigoArray(2) Then
-                        WrongAdapater = False
+                        WrongAdapter = False
                         IPDSPchanged = True
                         If setnewDSPIP() Then
                             IPDSPSetold = IPDSP
                         End If
 
                     Else
-                        WrongAdapater = True
+                        WrongAdapter = True
                     End If
                 Else
-                    WrongAdapater = True
+                    WrongAdapter = True
                 End If
             Else
-                WrongAdapater = True
+                WrongAdapter = True
             End If
 
         End If
 
-        If WrongAdapater = True Then
+        If WrongAdapter = True Then
 
             If Multinetwork = True Then
                 MsgBox("The selected ELRINIX is either in the wrong IP-range or you've selected the wrong Network adapter on the Network setup page.", MsgBoxStyle.Critical, "Wrong IP-range!")
@@ -797,7 +797,7 @@ Partial Public Class Main
         time = 0
         ' The port-9999 session opened by setnewDSPIP is closed here once the address change is
         ' done. In the wrong range no session was opened.
-        If WrongAdapater = False Then
+        If WrongAdapter = False Then
             tnSocket.Shutdown(System.Net.Sockets.SocketShutdown.Both)
             tnSocket.Disconnect(True)
             tnSocket.Close()

@@ -154,7 +154,7 @@ Partial Public Class Main
     Dim IPSelected As Boolean
     Dim IP As String
     Dim IPArray(3), IPArvigoArray(3) As String
-    Dim WrongAdapater As Boolean
+    Dim WrongAdapter As Boolean
 
     ''' <summary>
     ''' These fields are Shared, so every Main instance uses the same UdpClient and endpoint.
