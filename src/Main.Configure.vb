@@ -436,10 +436,10 @@ Partial Public Class Main
 #Region "Delegates"
     'Delegates for Cross Threading
     Private Delegate Sub AppendTextBoxDelegate(ByVal TB As TextBox, ByVal txt As String)
-    Private Delegate Sub AppendComboBoxDelegate(ByVal TB As ComboBox, ByVal Nr As Integer)
-    Private Delegate Sub AppendRichTextBoxDelegate(ByVal TB As RichTextBox, ByVal txt As String)
+    Private Delegate Sub AppendComboBoxDelegate(ByVal CB As ComboBox, ByVal Nr As Integer)
+    Private Delegate Sub AppendRichTextBoxDelegate(ByVal RTB As RichTextBox, ByVal txt As String)
     Private Delegate Sub AppendCheckBoxDelegate(ByVal CB As CheckBox, ByVal Checked As Boolean)
-    Private Delegate Sub AppendButtonDelegate(ByVal TB As Button, ByVal Value As Boolean)
+    Private Delegate Sub AppendButtonDelegate(ByVal BTN As Button, ByVal Value As Boolean)
     Private Delegate Sub AppendMaskedTextBoxDelegate(ByVal MTB As MaskedTextBox, ByVal txt As String)
 #End Region
 #Region "RGB"

@@ -113,7 +113,7 @@ Partial Public Class Main
         Dim receivedData As [Byte]()
         Dim DataBlock As String() = New String(5) {}
         Dim NumberOfPackets As Int32
-        Dim MacParts() As String
+        Dim EndpointParts() As String
         ' Cleared first so that a result left over from an earlier search is not taken as a found
         ' device by the check after the loop.
         IP_UDP(1) = ""
@@ -122,7 +122,7 @@ Partial Public Class Main
         ' Counts the replies read; the device list runs over indexes 1 to TotalPackets.
         Dim TotalPackets As Integer = 0
 
-        Dim abc As Integer
+        Dim i As Integer
         Dim DeviceList As String
         ' Reads until nothing is queued. The query's own 4-byte echo is passed over wherever it
         ' comes, and each 30-byte reply is stored at the next index, so the list starts at 1.
@@ -151,8 +151,8 @@ Partial Public Class Main
                 IP_UDP(x) = receivePoint.ToString
                 ' The endpoint string has the form "ip:port", so the part before the first colon
                 ' is the address.
-                MacParts = Split(IP_UDP(x), ":")
-                IP_UDP(x) = MacParts(0)
+                EndpointParts = Split(IP_UDP(x), ":")
+                IP_UDP(x) = EndpointParts(0)
                 ' Padding the address to 17 characters lines up the "MAC:" column.
                 ' lbArvigo_SelectedIndexChanged takes the first 15 characters, the longest IPv4
                 ' text, and strips the spaces to get the address back.
@@ -162,8 +162,8 @@ Partial Public Class Main
             End If
             NumberOfPackets = Client.Available
         End While
-        For abc = 1 To TotalPackets
-            DeviceList = DeviceList & IP_UDP(abc) & "MAC: 0" & MAC_UDP(abc) & vbCr
+        For i = 1 To TotalPackets
+            DeviceList = DeviceList & IP_UDP(i) & "MAC: 0" & MAC_UDP(i) & vbCr
         Next
         ' A device counts as found only when a reply filled index 1.
         If IP_UDP(1) = Nothing Then
@@ -222,7 +222,7 @@ Partial Public Class Main
     'Set IP of xPico
     Private Sub btnSetxPicoIP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetxPicoIP.Click
         Dim sendBytes As [Byte]() = New Byte(19) {0, 0, 0, 252, 73, 80, 45, 83, 69, 84, 85, 80, 0, 0, 0, 0, 0, 0, 0, 0}
-        Dim Struct As String
+        Dim SelectedDevice As String
         Dim xPicoIPBytes() As String = Split(mtbIPxPicoNew.Text, ".")
         Dim Parts As String()
         Dim A As Byte
@@ -231,12 +231,12 @@ Partial Public Class Main
         Dim D As Byte
         Dim IA As Byte
         Dim IB As Byte
-        Struct = lbARVIGO.SelectedItem
+        SelectedDevice = lbARVIGO.SelectedItem
         ' The last 5 characters of the list line are the final two MAC bytes as "xx:yy". They are
         ' parsed as hex and put into bytes 14 and 15, so the command only reaches the module with
         ' that MAC ending.
-        Struct = Microsoft.VisualBasic.Right$(Struct, 5)
-        Parts = Split(Struct, ":")
+        SelectedDevice = Microsoft.VisualBasic.Right$(SelectedDevice, 5)
+        Parts = Split(SelectedDevice, ":")
         ' Convert.ToByte throws an OverflowException for any octet above 255, and a
         ' FormatException on an empty mask part. Both happen before the port is bound and the
         ' buttons are disabled, so a wrong address leaves both as they were.
@@ -264,7 +264,7 @@ Partial Public Class Main
         ' 5 plus 19 steps of 5 brings the bar to exactly 100. The sleeps block the UI thread for
         ' about 6 s in total, which gives the module time to restart before it is searched for
         ' again.
-        For abc As Integer = 0 To 18
+        For i As Integer = 0 To 18
             Threading.Thread.Sleep(300)
             pbProgressBar.Value = pbProgressBar.Value + 5
         Next
@@ -685,13 +685,13 @@ Partial Public Class Main
         AllOK()
 
     End Sub
-    Private Sub AppendButtons(TB As Button, Value As Boolean)
+    Private Sub AppendButtons(BTN As Button, Value As Boolean)
         ' Invoke moves the change onto the UI thread, because these helpers are also called from
         ' BackgroundWorker threads.
-        If TB.InvokeRequired Then
-            TB.Invoke(New AppendButtonDelegate(AddressOf AppendButtons), TB, Value)
+        If BTN.InvokeRequired Then
+            BTN.Invoke(New AppendButtonDelegate(AddressOf AppendButtons), BTN, Value)
         Else
-            TB.Enabled = Value
+            BTN.Enabled = Value
         End If
     End Sub
 
@@ -711,19 +711,19 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub AppendComboBoxes(TB As ComboBox, Nr As Integer)
-        If TB.InvokeRequired Then
-            TB.Invoke(New AppendComboBoxDelegate(AddressOf AppendComboBoxes), TB, Nr)
+    Private Sub AppendComboBoxes(CB As ComboBox, Nr As Integer)
+        If CB.InvokeRequired Then
+            CB.Invoke(New AppendComboBoxDelegate(AddressOf AppendComboBoxes), CB, Nr)
         Else
-            TB.SelectedIndex = Nr
+            CB.SelectedIndex = Nr
         End If
     End Sub
 
-    Private Sub AppendRichTextBoxes(TB As RichTextBox, txt As String)
-        If TB.InvokeRequired Then
-            TB.Invoke(New AppendRichTextBoxDelegate(AddressOf AppendRichTextBoxes), TB, txt)
+    Private Sub AppendRichTextBoxes(RTB As RichTextBox, txt As String)
+        If RTB.InvokeRequired Then
+            RTB.Invoke(New AppendRichTextBoxDelegate(AddressOf AppendRichTextBoxes), RTB, txt)
         Else
-            TB.Text = RichTextBox1.Text & txt
+            RTB.Text = RichTextBox1.Text & txt
         End If
     End Sub
 
@@ -804,11 +804,11 @@ Partial Public Class Main
             NumberOfPackets = Client.Available 'Check if there are more Packets
         End While
         If check = 1 Then
-            answer = Me.UnicodeBytesToString(receivedData)
+            answer = Me.ASCIIBytesToString(receivedData)
             check = 0
         End If
     End Sub
-    Private Function UnicodeBytesToString(ByVal bytes() As Byte) As String
+    Private Function ASCIIBytesToString(ByVal bytes() As Byte) As String
         Return System.Text.ASCIIEncoding.ASCII.GetString(bytes)
     End Function
 
