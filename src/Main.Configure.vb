@@ -101,7 +101,6 @@ Partial Public Class Main
         ' ms wait.
         ConvertandSendUDP(GetFW)
         Threading.Thread.Sleep(100)
-        Dim RC As Boolean
         Dim Request() As String
         ' Only the text before the first carriage return is evaluated.
         Request = Split(answer, vbCr)      'Split Nachricht in einzelne "Bausteine"
@@ -109,8 +108,7 @@ Partial Public Class Main
         'Format of a Message:           "CONTENT"&CRLF which means: Teile(0)=CONTENT  Teile(1)=vbCr (shown as empty line)
         'Answers in this function:      SS=ELRINIX, Typ=Reader or Controller, Ver=x.xx.xx,
         'Example:                       SS=ELRINIX, Typ=ARVIGO, Ver=1.00.62, 
-        RC = FWVersionAuswerten(Request(0))
-        Return RC
+        Return FWVersionAuswerten(Request(0))
     End Function
 
     ''' <summary>
